@@ -8,6 +8,7 @@ Public Class Class_CheckRegiter
     Private Min_Registered As Boolean
     Private Min_UserString As String
     Private Min_RegisterString As String
+    Private Min_AddinName As String
 
     Public ReadOnly Property Registered() As Boolean
         Get
@@ -43,11 +44,23 @@ Public Class Class_CheckRegiter
         End Get
     End Property
 
-    Public Sub New()
+    Public ReadOnly Property MachineCode() As String
+        Get
+            Return Min_MachineCode
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' AddinName 是计数使用次数的加载项名称，次数记在程序的注册表项下该名称的值中
+    ''' </summary>
+    Public Sub New(ByVal AddinName As String)
         MyBase.New()
         Dim MachineCode As String
+        Dim machine As New GetMachineInfo.MachineInfo
+        MachineCode = machine.getCpu() & machine.GetDiskVolumeSerialNumber()
 
         Me.Min_MachineCode = MachineCode
+        Me.Min_AddinName = AddinName
         Me.Min_registerClass = New OperateRegistryClass.Register
 
         WriteInstallationDateRegedit()
@@ -144,6 +157,40 @@ Public Class Class_CheckRegiter
             Return daysLeft
         End If
     End Function
+
+    ''' <summary>
+    ''' 0 已注册；1 未注册，一次免费使用尚未用掉；2 试用30天已过；3 系统时间被调回；4 免费使用已用掉；-1 读不到注册信息
+    ''' </summary>
+    Public Function CheckStatus() As Integer
+        Try
+            If Registered Then Return 0
+            Min_DaysLeft = DaysCheck()
+            If Min_DaysLeft = -1 Then Return 3
+            If Min_DaysLeft > 30 Then Return 2
+            If EvaluateNumOfUses() = 0 Then Return 1
+            Return 4
+        Catch ex As Exception
+            Return -1
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 一次免费使用尚未用掉时为0，用掉后为已用次数，读不到次数时为-2
+    ''' </summary>
+    Public Function EvaluateNumOfUses() As Integer
+        Try
+            Return CInt(Min_registerClass.GetRegvalue(OperateRegistryClass.RegDomain.HKEY_CURRENT_USER,
+                "Software\" & Application.CompanyName & "\" & Application.ProductName & "\" & Application.ProductVersion, Min_AddinName))
+        Catch ex As Exception
+            Return -2
+        End Try
+    End Function
+
+    Public Sub UpdateNumOfUses()
+        Dim Path As String = "Software\" & Application.CompanyName & "\" & Application.ProductName & "\" & Application.ProductVersion
+        Min_registerClass.SetRegValue(OperateRegistryClass.RegDomain.HKEY_CURRENT_USER, Path, Min_AddinName,
+            CInt(Min_registerClass.GetRegvalue(OperateRegistryClass.RegDomain.HKEY_CURRENT_USER, Path, Min_AddinName)) + 1)
+    End Sub
 
     Public Function CheckRegisterString(ByVal strOrderID As String, ByVal strRegisterString As String) As Boolean
         If (Registered AndAlso (Me.Min_UserString = strOrderID) AndAlso

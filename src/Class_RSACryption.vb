@@ -42,7 +42,7 @@ Public Class Class_RSACryption
             Dim i As Integer = 64
             Dim sb As New System.Text.StringBuilder()
             Do While x >= 0
-                If x = 0 Then
+                If x = byteEncrypt.Length \ 64 Then
                     i = byteEncrypt.Length Mod 64
                 End If
                 If i = 0 Then
@@ -55,6 +55,7 @@ Public Class Class_RSACryption
                 Dim temprs As Byte() = rsa.Encrypt(temp, False)
                 Dim str As String = Convert.ToBase64String(temprs)
                 sb.Append(str)
+                i = 64
                 x -= 1
             Loop
             Dim m_strEncrypt As String = sb.ToString()
@@ -94,25 +95,26 @@ Public Class Class_RSACryption
             Dim rsa As New RSACryptoServiceProvider()
             rsa.FromXmlString(xmlPrivateKey)
             Dim m_strDecrypt As String
-            Dim sbStringBuilder As New StringBuilder()
+            Dim msDecrypt As New MemoryStream()
             Dim s As String = m_strDecryptString
-            Dim x As Integer = s.Length \ 88
-            Dim i As Integer = 88
+            Dim blk As Integer = ((rsa.KeySize \ 8 + 2) \ 3) * 4
+            Dim x As Integer = s.Length \ blk
+            Dim i As Integer = blk
             Do While x >= 0
-                If x = 0 Then
-                    i = s.Length Mod 88
+                If x = s.Length \ blk Then
+                    i = s.Length Mod blk
                 End If
                 If i = 0 Then
                     x -= 1
-                    i = 88
+                    i = blk
                     Continue Do
                 End If
-                Dim temp As String = s.Substring(88 * x, i)
+                Dim temp As String = s.Substring(blk * x, i)
                 Dim temds As Byte() = rsa.Decrypt(Convert.FromBase64String(temp), False)
-                sbStringBuilder.Append(Encoding.UTF8.GetString(temds))
+                msDecrypt.Write(temds, 0, temds.Length)
                 x -= 1
             Loop
-            m_strDecrypt = sbStringBuilder.ToString()
+            m_strDecrypt = Encoding.UTF8.GetString(msDecrypt.ToArray())
             Return m_strDecrypt
         Catch
         End Try

@@ -5,6 +5,13 @@ Public Class frmRegister
 
     Dim CurrentCheckRegiter As Class_CheckRegiter
 
+    Public Sub New(ByVal AppName As String)
+        InitializeComponent()
+        CurrentCheckRegiter = New Class_CheckRegiter(AppName)
+        CurrentMachineCode = CurrentCheckRegiter.MachineCode
+        txtOrderID.Text = CurrentMachineCode
+    End Sub
+
     Private Sub frmRegister_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         If txtRegisterCode.Text = "" Then Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
@@ -21,7 +28,9 @@ Public Class frmRegister
     End Sub
 
     Private Function CheckRegister() As Boolean
-        Dim OutState As Boolean = True
+        Dim OutState As Boolean
+        CurrentCheckRegiter.WriteRegisterString(txtOrderID.Text, txtRegisterCode.Text)
+        OutState = CurrentCheckRegiter.CheckRegisterString(txtOrderID.Text, txtRegisterCode.Text)
 
         Return OutState
     End Function

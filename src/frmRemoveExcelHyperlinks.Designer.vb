@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmRemoveExcelHyperlinks
     Inherits System.Windows.Forms.Form
 
@@ -182,7 +183,6 @@ Partial Class frmRemoveExcelHyperlinks
         'frmRemoveExcelHyperlinks
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.AutoSize = True
         Me.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.ClientSize = New System.Drawing.Size(284, 293)
         Me.Controls.Add(Me.StatusStrip1)

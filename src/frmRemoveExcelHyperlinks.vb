@@ -32,7 +32,7 @@ Public Class frmRemoveExcelHyperlinks
                        "该加载项只有一次使用机会！")
                 MsgBox("请联系QQ:12345678获取序列号。稍后，将为您启动注册窗体！")
 
-                Dim rgForm As New frmRegsiter(Me.Text)
+                Dim rgForm As New frmRegister(Me.Text)
                 rgForm.ShowDialog()
 
             Case 2
@@ -41,7 +41,7 @@ Public Class frmRemoveExcelHyperlinks
                 MsgBox("对不起，您的注册期限已到！")
                 MsgBox("请联系QQ:12345678获取序列号。稍后，将为您启动注册窗体！")
 
-                Dim rgForm As New frmRegsiter(Me.Text)
+                Dim rgForm As New frmRegister(Me.Text)
                 rgForm.ShowDialog()
 
             Case 3
@@ -50,7 +50,7 @@ Public Class frmRemoveExcelHyperlinks
                 MsgBox("对不起，您的注册期限已到！")
                 MsgBox("请联系QQ:12345678获取序列号。稍后，将为您启动注册窗体！")
 
-                Dim rgForm As New frmRegsiter(Me.Text)
+                Dim rgForm As New frmRegister(Me.Text)
                 rgForm.ShowDialog()
 
             Case 4
@@ -59,7 +59,7 @@ Public Class frmRemoveExcelHyperlinks
                 MsgBox("未经注册，您只能使用一次！")
                 MsgBox("请联系QQ:12345678获取序列号。稍后，将为您启动注册窗体！")
 
-                Dim rgForm As New frmRegsiter(Me.Text)
+                Dim rgForm As New frmRegister(Me.Text)
                 rgForm.ShowDialog()
 
             Case Else
@@ -67,7 +67,7 @@ Public Class frmRemoveExcelHyperlinks
                 MsgBox("找不到软件注册信息！")
                 MsgBox("请联系QQ:12345678获取序列号。稍后，将为您启动注册窗体！")
 
-                Dim rgForm As New frmRegsiter(Me.Text)
+                Dim rgForm As New frmRegister(Me.Text)
                 rgForm.ShowDialog()
 
         End Select
@@ -125,6 +125,7 @@ Public Class frmRemoveExcelHyperlinks
                 m_app.DisplayAlerts = True
                 '  Open up the workbook.
                 m_app.Workbooks.Open(txtSourcePath.Text)
+                f_Common.m_xlApp = m_app
 
                 m_app.ScreenUpdating = True
                 m_app.AskToUpdateLinks = True
@@ -175,6 +176,7 @@ Public Class frmRemoveExcelHyperlinks
     End Function
 
     Private Sub InitCheckBox()
+        rbtnSpecificSheet.Enabled = True
 
     End Sub
 
@@ -199,7 +201,7 @@ Public Class frmRemoveExcelHyperlinks
                        "若您需要再次使用该软件加载项，请购买注册苡加载项！")
                 MsgBox("请联系QQ:12345678获取序列号。稍后，将为您启动注册窗体！")
 
-                Dim rgForm As New frmRegsiter(Me.Text)
+                Dim rgForm As New frmRegister(Me.Text)
                 rgForm.ShowDialog()
                 Exit Sub
 
@@ -221,8 +223,7 @@ Public Class frmRemoveExcelHyperlinks
                 fRemoveOneSheetHyperLink(m_ws)
             Next
         Else
-            ' This branch works on whatever sheet f_Common.f_GetActiveWs returns, not necessarily
-            ' a sheet of m_wb.
+            ' The active sheet of the workbook that the window opened.
             Call fRemoveOneSheetHyperLink(f_Common.f_GetActiveWs)
         End If
 
@@ -232,7 +233,12 @@ Public Class frmRemoveExcelHyperlinks
         Dim tar1 As Excel.Worksheet = f_Common.f_GetActiveWs()
         ' This is refreshed every time the form gets focus, so it follows the sheet active at that
         ' moment.
-        sheetName = tar1.Name
+        If tar1 IsNot Nothing Then sheetName = tar1.Name
+    End Sub
+
+    Private Sub RegisterToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles RegisterToolStripMenuItem1.Click
+        Dim rgForm As New frmRegister(Me.Text)
+        rgForm.ShowDialog()
     End Sub
 
     Private Sub btnMore_Click(sender As System.Object, e As System.EventArgs)
