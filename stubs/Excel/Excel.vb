@@ -21,7 +21,7 @@ Public Class Application
 
     Public ReadOnly Property ActiveWorkbook As Workbook
         Get
-            Return Workbooks.LastOrDefault()
+            Return Workbooks.Active
         End Get
     End Property
 
@@ -39,14 +39,24 @@ Public Class Application
 End Class
 
 Public Class Workbooks
-    Inherits List(Of Workbook)
+    Private ReadOnly m_Open As New List(Of Workbook)
+
+    Friend ReadOnly Property Active As Workbook
+        Get
+            Return m_Open.LastOrDefault()
+        End Get
+    End Property
+
+    Friend Sub Remove(ByVal wb As Workbook)
+        m_Open.Remove(wb)
+    End Sub
 
     Public Function Open(ByVal Filename As String) As Workbook
         If Path.GetExtension(Filename).ToLower = ".xlsb" Then
             Throw New NotSupportedException(".xlsb workbooks open only in real Excel, not in this stand-in: " & Filename)
         End If
         Dim wb As New Workbook(Me, Filename)
-        Add(wb)
+        m_Open.Add(wb)
         Console.WriteLine("Opened " & Filename)
         For Each ws As Worksheet In wb.Worksheets
             Console.WriteLine("{0}: {1} hyperlinks", ws.Name, ws.Sheet.GetHyperlinkList().Count)
@@ -59,7 +69,7 @@ Public Class Workbook
     Private ReadOnly m_Owner As Workbooks
     Private ReadOnly m_FileName As String
     Friend ReadOnly Book As IWorkbook
-    Public ReadOnly Property Worksheets As New List(Of Worksheet)
+    Public ReadOnly Property Worksheets As IReadOnlyList(Of Worksheet)
     Public ReadOnly Property Windows As New Windows
 
     Friend Sub New(ByVal owner As Workbooks, ByVal fileName As String)
@@ -68,9 +78,7 @@ Public Class Workbook
         Using fs As FileStream = File.OpenRead(fileName)
             Book = WorkbookFactory.Create(fs)
         End Using
-        For i As Integer = 0 To Book.NumberOfSheets - 1
-            Worksheets.Add(New Worksheet(Book.GetSheetAt(i)))
-        Next
+        Worksheets = Enumerable.Range(0, Book.NumberOfSheets).Select(Function(i) New Worksheet(Book.GetSheetAt(i))).ToList()
     End Sub
 
     Public Sub Close(Optional ByVal SaveChanges As Boolean = False)

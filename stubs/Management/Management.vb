@@ -42,12 +42,22 @@ Namespace System.Management
         Public Function GetInstances() As ManagementObjectCollection
             Dim instance As New ManagementObject(m_Path)
             instance.Get()
-            Return New ManagementObjectCollection From {instance}
+            Return New ManagementObjectCollection(instance)
         End Function
     End Class
 
     Public Class ManagementObjectCollection
-        Inherits List(Of ManagementObject)
+        Implements IEnumerable
+
+        Private ReadOnly m_Objects As ManagementObject()
+
+        Friend Sub New(ParamArray objects() As ManagementObject)
+            m_Objects = objects
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return m_Objects.GetEnumerator()
+        End Function
     End Class
 
     Public Class PropertyData
