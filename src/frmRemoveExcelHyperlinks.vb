@@ -82,14 +82,21 @@ Public Class frmRemoveExcelHyperlinks
             clrRegister.UpdateNumOfUses()
         End If
 
+        ' The user may already have closed the workbook or quit Excel from Excel's window.
         If Not m_wb Is Nothing Then
             ' Changes not already saved in the visible Excel window are discarded here, so removed
             ' hyperlinks only persist if the user saved them in Excel.
-            m_wb.Close(SaveChanges:=False)
+            Try
+                m_wb.Close(SaveChanges:=False)
+            Catch ex As Runtime.InteropServices.COMException
+            End Try
         End If
 
         If m_app IsNot Nothing Then
-            m_app.Quit()
+            Try
+                m_app.Quit()
+            Catch ex As Runtime.InteropServices.COMException
+            End Try
         End If
     End Sub
 
@@ -121,6 +128,13 @@ Public Class frmRemoveExcelHyperlinks
 
             If f_CheckFileExtOK(FileExtStr, XlFileFormat) = True Then
 
+                ' The Excel started for an earlier workbook quits first, unless the user quit it already.
+                If m_app IsNot Nothing Then
+                    Try
+                        m_app.Quit()
+                    Catch ex As Runtime.InteropServices.COMException
+                    End Try
+                End If
                 m_app = New Microsoft.Office.Interop.Excel.Application
                 m_app.DisplayAlerts = True
                 '  Open up the workbook.

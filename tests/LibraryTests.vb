@@ -39,12 +39,13 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
-    Public Sub RsaRoundTripsATextOfSeveralBlocksAndBytes()
+    Public Sub RsaRoundTripsTextsOfSeveralAndOfWholeBlocksAndBytes()
         Dim rsa As New Class_RSACryption
         Dim privateKey As String = Nothing, publicKey As String = Nothing
         rsa.RSAKey(privateKey, publicKey)
         Dim text As String = String.Join(" ", Enumerable.Repeat("超链接删除 removes hyperlinks;", 9))
         Assert.Equal(text, rsa.RSADecrypt(privateKey, rsa.RSAEncrypt(publicKey, text)))
+        Assert.Equal(New String("x"c, 128), rsa.RSADecrypt(privateKey, rsa.RSAEncrypt(publicKey, New String("x"c, 128))))
         Dim cipher As String = rsa.RSAEncrypt(publicKey, Encoding.UTF8.GetBytes("hello world"))
         Assert.Equal("hello world", rsa.RSADecrypt(privateKey, Convert.FromBase64String(cipher)))
     End Sub

@@ -43,7 +43,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub ClosingCountsOneUseAndClosesTheWorkbookUnsaved()
+    Public Sub ClosingCountsOneUseAndClosesTheWorkbookUnsavedUnlessTheUserQuitExcelFirst()
         CleanRegistryKey()
         Dim form As frmRemoveExcelHyperlinks = OpenWorkbook()
         SetPrivate(form, "clrRegister", New Class_CheckRegiter(form.Text))
@@ -52,6 +52,12 @@ Public Class MainWindowTests
         Assert.Equal(1, New Class_CheckRegiter(form.Text).EvaluateNumOfUses())
         Assert.Equal({"2 link 0", "3 link 0", "4 link 0"}, ReadWorkbook(form.txtSourcePath.Text))
         Assert.Null(CType(GetPrivate(form, "m_app"), Excel.Application).ActiveWorkbook)
+
+        form = OpenWorkbook()
+        SetPrivate(form, "clrRegister", New Class_CheckRegiter(form.Text))
+        CType(GetPrivate(form, "m_app"), Excel.Application).Quit()
+        CallPrivate(form, "frmRemoveExcelHyperlinks_FormClosed", form, New FormClosedEventArgs(CloseReason.UserClosing))
+        Assert.Equal(2, New Class_CheckRegiter(form.Text).EvaluateNumOfUses())
     End Sub
 
     <Fact>

@@ -2,6 +2,7 @@
 ' It holds only the members that src/ calls, reads and writes the real workbook with NPOI
 ' (.xls, .xlsx, .xlsm), and prints to standard output what Excel's window would show.
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports NPOI.SS.UserModel
 Imports NPOI.SS.Util
 
@@ -33,7 +34,13 @@ Public Class Application
         End Get
     End Property
 
+    Private m_Quit As Boolean
+
+    ''' <summary>Excel closes its workbooks unsaved; once it has quit, a call to it fails as COM reports it.</summary>
     Public Sub Quit()
+        If m_Quit Then Throw New COMException("The RPC server is unavailable.", &H800706BA)
+        m_Quit = True
+        Workbooks.Clear()
         Console.WriteLine("Excel quit")
     End Sub
 End Class
@@ -47,8 +54,12 @@ Public Class Workbooks
         End Get
     End Property
 
-    Friend Sub Remove(ByVal wb As Workbook)
-        m_Open.Remove(wb)
+    Friend Function Remove(ByVal wb As Workbook) As Boolean
+        Return m_Open.Remove(wb)
+    End Function
+
+    Friend Sub Clear()
+        m_Open.Clear()
     End Sub
 
     Public Function Open(ByVal Filename As String) As Workbook
@@ -81,14 +92,15 @@ Public Class Workbook
         Worksheets = Enumerable.Range(0, Book.NumberOfSheets).Select(Function(i) New Worksheet(Book.GetSheetAt(i))).ToList()
     End Sub
 
+    ''' <summary>A workbook already closed, by the user or by Excel quitting, is disconnected, as COM reports it.</summary>
     Public Sub Close(Optional ByVal SaveChanges As Boolean = False)
+        If Not m_Owner.Remove(Me) Then Throw New COMException("The object invoked has disconnected from its clients.", &H80010108)
         If SaveChanges Then
             Using fs As New FileStream(m_FileName, FileMode.Create)
                 Book.Write(fs)
             End Using
         End If
         Book.Close()
-        m_Owner.Remove(Me)
         Console.WriteLine("Closed {0} ({1})", m_FileName, If(SaveChanges, "saved", "not saved"))
     End Sub
 End Class
