@@ -92,6 +92,13 @@ Public Class frmRemoveExcelHyperlinks
             End Try
         End If
 
+        QuitExcel()
+    End Sub
+
+    ''' <summary>
+    ''' Quits the Excel that the window started, unless the user quit it already.
+    ''' </summary>
+    Private Sub QuitExcel()
         If m_app IsNot Nothing Then
             Try
                 m_app.Quit()
@@ -128,13 +135,8 @@ Public Class frmRemoveExcelHyperlinks
 
             If f_CheckFileExtOK(FileExtStr, XlFileFormat) = True Then
 
-                ' The Excel started for an earlier workbook quits first, unless the user quit it already.
-                If m_app IsNot Nothing Then
-                    Try
-                        m_app.Quit()
-                    Catch ex As Runtime.InteropServices.COMException
-                    End Try
-                End If
+                ' The Excel started for an earlier workbook quits first.
+                QuitExcel()
                 m_app = New Microsoft.Office.Interop.Excel.Application
                 m_app.DisplayAlerts = True
                 '  Open up the workbook.
