@@ -42,41 +42,41 @@ Public Class MD5Pass
         Return LShift(lValue, iShiftBits) Or RShift(lValue, 32 - iShiftBits)
     End Function
 
-    Private Shared Function AddUnsigned(e As Long, o As Long) As Long
-        Return (e + o) And &HFFFFFFFFL
+    Private Shared Function AddUnsigned(lX As Long, lY As Long) As Long
+        Return (lX + lY) And &HFFFFFFFFL
     End Function
-    Private Shared Function RoundF(e As Long, o As Long, t As Long) As Long
-        Return ((e And o) Or ((Not e) And t)) And &HFFFFFFFFL
+    Private Shared Function RoundF(x As Long, y As Long, z As Long) As Long
+        Return ((x And y) Or ((Not x) And z)) And &HFFFFFFFFL
     End Function
-    Private Shared Function RoundG(e As Long, o As Long, t As Long) As Long
-        Return ((e And t) Or (o And (Not t))) And &HFFFFFFFFL
+    Private Shared Function RoundG(x As Long, y As Long, z As Long) As Long
+        Return ((x And z) Or (y And (Not z))) And &HFFFFFFFFL
     End Function
-    Private Shared Function RoundH(e As Long, o As Long, t As Long) As Long
-        Return (e Xor o Xor t) And &HFFFFFFFFL
+    Private Shared Function RoundH(x As Long, y As Long, z As Long) As Long
+        Return (x Xor y Xor z) And &HFFFFFFFFL
     End Function
-    Private Shared Function RoundI(e As Long, o As Long, t As Long) As Long
-        Return (o Xor (e Or (Not t))) And &HFFFFFFFFL
+    Private Shared Function RoundI(x As Long, y As Long, z As Long) As Long
+        Return (y Xor (x Or (Not z))) And &HFFFFFFFFL
     End Function
 
-    Private Shared Sub StepFF(ByRef e As Long, o As Long, t As Long, u As Long, v As Long, w As Long, x As Long)
-        e = AddUnsigned(RotateLeft(AddUnsigned(e, AddUnsigned(AddUnsigned(RoundF(o, t, u), v), x)), w), o)
+    Private Shared Sub StepFF(ByRef a As Long, b As Long, c As Long, d As Long, x As Long, s As Long, ac As Long)
+        a = AddUnsigned(RotateLeft(AddUnsigned(a, AddUnsigned(AddUnsigned(RoundF(b, c, d), x), ac)), s), b)
     End Sub
-    Private Shared Sub StepGG(ByRef e As Long, o As Long, t As Long, u As Long, v As Long, w As Long, x As Long)
-        e = AddUnsigned(RotateLeft(AddUnsigned(e, AddUnsigned(AddUnsigned(RoundG(o, t, u), v), x)), w), o)
+    Private Shared Sub StepGG(ByRef a As Long, b As Long, c As Long, d As Long, x As Long, s As Long, ac As Long)
+        a = AddUnsigned(RotateLeft(AddUnsigned(a, AddUnsigned(AddUnsigned(RoundG(b, c, d), x), ac)), s), b)
     End Sub
-    Private Shared Sub StepHH(ByRef e As Long, o As Long, t As Long, u As Long, v As Long, w As Long, x As Long)
-        e = AddUnsigned(RotateLeft(AddUnsigned(e, AddUnsigned(AddUnsigned(RoundH(o, t, u), v), x)), w), o)
+    Private Shared Sub StepHH(ByRef a As Long, b As Long, c As Long, d As Long, x As Long, s As Long, ac As Long)
+        a = AddUnsigned(RotateLeft(AddUnsigned(a, AddUnsigned(AddUnsigned(RoundH(b, c, d), x), ac)), s), b)
     End Sub
-    Private Shared Sub StepII(ByRef e As Long, o As Long, t As Long, u As Long, v As Long, w As Long, x As Long)
-        e = AddUnsigned(RotateLeft(AddUnsigned(e, AddUnsigned(AddUnsigned(RoundI(o, t, u), v), x)), w), o)
+    Private Shared Sub StepII(ByRef a As Long, b As Long, c As Long, d As Long, x As Long, s As Long, ac As Long)
+        a = AddUnsigned(RotateLeft(AddUnsigned(a, AddUnsigned(AddUnsigned(RoundI(b, c, d), x), ac)), s), b)
     End Sub
 
     ''' <summary>
     ''' The message's UTF-8 bytes as 32-bit words, low byte first, padded with a 1 bit, zeros
     ''' and the bit length to a whole number of 16-word blocks.
     ''' </summary>
-    Private Shared Function ConvertToWordArray(e As Object) As Object
-        Dim bytes As Byte() = Text.Encoding.UTF8.GetBytes(CStr(e))
+    Private Shared Function ConvertToWordArray(sMessage As String) As Long()
+        Dim bytes As Byte() = Text.Encoding.UTF8.GetBytes(sMessage)
         Dim lNumberOfWords As Integer = ((bytes.Length + 8) \ 64 + 1) * 16
         Dim lWordArray(lNumberOfWords - 1) As Long
         For i As Integer = 0 To bytes.Length - 1
