@@ -37,8 +37,7 @@ Public Class Class_RSACryption
             Dim byteEncrypt As Byte() = Encoding.UTF8.GetBytes(m_strEncryptString)
             Dim rsa As New RSACryptoServiceProvider()
             rsa.FromXmlString(xmlPublicKey)
-            Dim x As Integer = 0
-            x = byteEncrypt.Length \ 64
+            Dim x As Integer = byteEncrypt.Length \ 64
             Dim i As Integer = 64
             Dim sb As New System.Text.StringBuilder()
             Do While x >= 0
@@ -53,13 +52,11 @@ Public Class Class_RSACryption
                 Dim temp As Byte() = New Byte(i - 1) {}
                 Array.Copy(byteEncrypt, 64 * x, temp, 0, i)
                 Dim temprs As Byte() = rsa.Encrypt(temp, False)
-                Dim str As String = Convert.ToBase64String(temprs)
-                sb.Append(str)
+                sb.Append(Convert.ToBase64String(temprs))
                 i = 64
                 x -= 1
             Loop
-            Dim m_strEncrypt As String = sb.ToString()
-            Return m_strEncrypt
+            Return sb.ToString()
         Catch
         End Try
     End Function
@@ -72,13 +69,12 @@ Public Class Class_RSACryption
     ''' <param name="EncryptString">字节流</param>
     ''' <returns>密文</returns>
     ''' <remarks></remarks>
-    Public Function RSAEncrypt(ByVal xmlPublicKey As [String], ByVal EncryptString As Byte()) As String
+    Public Function RSAEncrypt(ByVal xmlPublicKey As String, ByVal EncryptString As Byte()) As String
         Try
             Dim rsa As New RSACryptoServiceProvider()
             rsa.FromXmlString(xmlPublicKey)
             Dim temprs As Byte() = rsa.Encrypt(EncryptString, False)
-            Dim sout As String = Convert.ToBase64String(temprs)
-            Return sout
+            Return Convert.ToBase64String(temprs)
         Catch
         End Try
     End Function
@@ -94,7 +90,6 @@ Public Class Class_RSACryption
         Try
             Dim rsa As New RSACryptoServiceProvider()
             rsa.FromXmlString(xmlPrivateKey)
-            Dim m_strDecrypt As String
             Dim msDecrypt As New MemoryStream()
             Dim s As String = m_strDecryptString
             Dim blk As Integer = ((rsa.KeySize \ 8 + 2) \ 3) * 4
@@ -114,8 +109,7 @@ Public Class Class_RSACryption
                 msDecrypt.Write(temds, 0, temds.Length)
                 x -= 1
             Loop
-            m_strDecrypt = Encoding.UTF8.GetString(msDecrypt.ToArray())
-            Return m_strDecrypt
+            Return Encoding.UTF8.GetString(msDecrypt.ToArray())
         Catch
         End Try
     End Function
@@ -126,7 +120,7 @@ Public Class Class_RSACryption
     ''' <param name="DecryptString">字节流</param>
     ''' <returns>明文</returns>
     ''' <remarks></remarks>
-    Public Function RSADecrypt(ByVal xmlPrivateKey As [String], ByVal DecryptString As Byte()) As String
+    Public Function RSADecrypt(ByVal xmlPrivateKey As String, ByVal DecryptString As Byte()) As String
         Dim rsa As New RSACryptoServiceProvider()
         rsa.FromXmlString(xmlPrivateKey)
         Dim rs As Byte() = rsa.Decrypt(DecryptString, False)
