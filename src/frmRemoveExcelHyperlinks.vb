@@ -170,12 +170,12 @@ Public Class frmRemoveExcelHyperlinks
                 XlFileFormat = Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookDefault
 
             Case ".xlsm"
-                XlFileFormat = Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookMacroEnabled
+                XlFileFormat = Microsoft.Office.Interop.Excel.XlFileFormat.xlOpenXMLWorkbookMacroEnabled
 
             ' .xlsb is accepted even though the dialog filter only offers it under all files.
             Case ".xlsb"
 
-                XlFileFormat = Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookBin
+                XlFileFormat = Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel12
 
             Case ".xls"
 

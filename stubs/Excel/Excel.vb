@@ -8,9 +8,9 @@ Imports NPOI.SS.Util
 
 Public Enum XlFileFormat
     xlWorkbookNormal = -4143
-    xlWorkbookBin = 50
+    xlExcel12 = 50
     xlWorkbookDefault = 51
-    xlWorkbookMacroEnabled = 52
+    xlOpenXMLWorkbookMacroEnabled = 52
 End Enum
 
 Public Class Application
