@@ -246,10 +246,10 @@ Public Class frmRemoveExcelHyperlinks
     End Sub
 
     Private Sub frmRemoveExcelHyperlinks_Activated(sender As System.Object, e As System.EventArgs) Handles Me.Activated
-        Dim tar1 As Excel.Worksheet = f_Common.f_GetActiveWs()
+        Dim activeWs As Excel.Worksheet = f_Common.f_GetActiveWs()
         ' This is refreshed every time the form gets focus, so it follows the sheet active at that
         ' moment.
-        If tar1 IsNot Nothing Then sheetName = tar1.Name
+        If activeWs IsNot Nothing Then sheetName = activeWs.Name
     End Sub
 
     Private Sub RegisterToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles RegisterToolStripMenuItem1.Click
